@@ -218,6 +218,7 @@ Friend Class LicenseForm
         PurchaseOption.Text = StringLookup.qm(34525) + _productName
         RegisterOption.Text = StringLookup.qm(34253) + _productName
         TrialOption.Text = StringLookup.qm(34153) + _productName
+        _specialsLoaded = LoadSpecials()
     End Sub
 
     Private Sub PurchaseMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PurchaseMenuItem.Click

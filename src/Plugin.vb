@@ -80,7 +80,18 @@ Public Class Plugin
             sDatabasePad = (MyActApp.PADFileToOpen).ToString()
             sUsername = (ACTFM.CurrentUser.UserLogOn).ToString()
 
+            ' The menus come only with a registered licence or the trial the user goes on with.
+            Dim License As New LicenseForm
+            License.ProductName = "ValdaTro"
+            License.CheckStoredActivation()
+            If Not License.IsRegistered Then License.ShowDialog()
+            If Not (License.IsRegistered OrElse License.DialogResult = DialogResult.OK) Then Exit Sub
+
             Me.AddMenuItem("se.ControlCenter", "CCE", New CommandHandler(AddressOf CCEssentials))
+            If File.Exists(GetACTInstallPath() & "CCMenu.txt") Then
+                Me.ReadCCMenus()
+                Me.AddCCMenus()
+            End If
 
             ACTFM = MyActApp.ActFramework
 
@@ -93,6 +104,7 @@ Public Class Plugin
     Private Sub MyActApp_BeforeLogoff(ByVal sender As Object, ByVal e As System.EventArgs)
         ' This clears the flag so it does not carry over into the next logon.
         blnHavePassword = False
+        Me.RemoveCCMenus()
     End Sub
     Private Sub MyActApp_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
@@ -280,7 +292,7 @@ Public Class Plugin
         If (astrCCMenuFile.Trim().StartsWith("X::")) Then
             MyItems.Kind = "MENU3"
             Dim Title As String
-            SomeItems = (astrCCMenuFile.IndexOf(":"))
+            SomeItems = (astrCCMenuFile.IndexOf(":", 3))
             MyItems.Title = (astrCCMenuFile.Substring(3, (SomeItems - 3)))
             Title = (Trim((astrCCMenuFile.Substring((SomeItems + 1), (astrCCMenuFile.Length - (SomeItems + 1))))))
             ' Collection keys are case-insensitive, so a repeated MENU3 title throws
@@ -290,13 +302,13 @@ Public Class Plugin
             MyItems.Menu3 = mnu3
         ElseIf (astrCCMenuFile.Trim().StartsWith("PR::")) Then
             MyItems.Kind = "MENU2"
-            MyItems.Title = astrCCMenuFile.Substring(2)
-            mnu2 = astrCCMenuFile.Substring(2)
+            MyItems.Title = astrCCMenuFile.Substring(4)
+            mnu2 = astrCCMenuFile.Substring(4)
             mnu3 = String.Empty
         ElseIf (astrCCMenuFile.Trim().StartsWith("R::")) Then
             MyItems.Kind = "MENU1"
-            MyItems.Title = astrCCMenuFile.Substring(1)
-            mnu1 = astrCCMenuFile.Substring(1)
+            MyItems.Title = astrCCMenuFile.Substring(3)
+            mnu1 = astrCCMenuFile.Substring(3)
             mnu2 = String.Empty
             mnu3 = String.Empty
         Else
@@ -344,11 +356,11 @@ Public Class Plugin
 #Region "Control Center Essentials"
     Private Sub CCEssentials()
         Dim x As Object = New frmReportPicker
-        x.MYACTAPP = MyActApp
-        x.Execute()
+        x.app = MyActApp
+        x.ShowDialog()
         ' RunRpt reads cProgramselector from the worker thread. A second launch before that read
         ' overwrites it. Only Nothing counts as cancel; an empty name still starts a thread.
-        cProgramselector = x.ReportName
+        cProgramselector = x.ReportToRun
         If cProgramselector IsNot Nothing Then
             StartThread("")
         End If
@@ -368,7 +380,8 @@ Public Class Plugin
             Dim ReportTitle As String = MyText
             ' strReportName is Shared, so every thread and Plugin instance sees the last value. It
             ' is set before the viewer is constructed.
-            strReportName = cProgramselector
+            ' A CCMenu.txt item runs the report kept for its title; CCE runs the picker's choice.
+            strReportName = If(ReportTitle = "", cProgramselector, colMenuItems(ReportTitle))
             Rptform = New frmCrystalViewer
         Catch ex As Exception
             MessageBox.Show(ex.Message)

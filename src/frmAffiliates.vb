@@ -1,4 +1,6 @@
 Public Class frmAffiliates
+    Private Const c_AffiliatesXML_File As String = "Affiliates.xml"
+    Private Const c_t_Affiliate_Name As String = "CompanyName"
     Private af_AffiliateID As String
     Private ds As New Affiliates
 
@@ -43,7 +45,7 @@ Public Class frmAffiliates
             ' read.
             ds.Clear()
             ds.ReadXml(dir & c_AffiliatesXML_File)
-            AffiliatesComboBox.DataSource = ds.Tables("Affiliate")
+            AffiliatesComboBox.DataSource = ds.Tables("Affiliates")
 
         Else
             System.Windows.Forms.MessageBox.Show("Operation Failed to Process Data From Source; Please check Database!")
@@ -57,7 +59,7 @@ Public Class frmAffiliates
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         ' The combo is bound to this same table, so SelectedIndex is also the row index; column 1
         ' holds the identifier. Setting DialogResult closes the form.
-        Me.AffiliateID = CType(ds.Tables("Affiliate").Rows.Item(AffiliatesComboBox.SelectedIndex).Item(1), String)
+        Me.AffiliateID = CType(ds.Tables("Affiliates").Rows.Item(AffiliatesComboBox.SelectedIndex).Item(1), String)
 
     End Sub
 

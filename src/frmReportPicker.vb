@@ -129,7 +129,7 @@ Public Class frmReportPicker
     Private Sub loadReports()
         'try catch block shows for errors in the code
         Try
-            Dim sPath = ReadReportPath(ExecutingPath() & "\Aurigma Reports")
+            Dim sPath = ReadReportPath(ExecutingPath())
             ' GetFiles returns full paths, which the next step trims into the titles shown and
             ' saved.
             Dim files() As String = IO.Directory.GetFiles(sPath, "*.rpt")
@@ -293,7 +293,8 @@ Public Class frmReportPicker
 
     'REMOVE ALL REPORTS FROM FAVORITES LISTVIEW
     Private Sub btnAllLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllLeftButton.Click
-        For Each lvi As ListViewItem In FavoriteReportsList.Items
+        ' The loop walks a copy, because it removes each item from the list it would walk.
+        For Each lvi As ListViewItem In New ArrayList(FavoriteReportsList.Items)
             ' creates a clone to put in the listview 
             Dim temp As ListViewItem
             temp = lvi.Clone
