@@ -226,7 +226,7 @@ Friend Class LicenseForm
         ContinueButton_Click(sender, e)
     End Sub
 
-    Private Sub ContinueButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContinueButton.Click, PurchaseMenuItem.Click
+    Private Sub ContinueButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContinueButton.Click
         ' DialogResult starts as OK. The purchase path (when not registered) and the register path
         ' set it to Cancel, so OK remains only for the trial option or for purchase while already
         ' registered.

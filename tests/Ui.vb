@@ -5,8 +5,9 @@ Imports System.Threading
 
 ''' <summary>
 ''' Drives the program's windows as a user would. Run starts a test on its own STA thread; each step
-''' acts, in order, on the next window of its type that shows (on whichever thread owns it), and every
-''' message box is read into Messages and closed.
+''' acts, in order, on the next window of its type that shows (on whichever thread owns it). Every
+''' message box's text, and the type of any other dialog that no step expects, goes into Messages, and
+''' that window is closed.
 ''' </summary>
 Public Class Ui
     Public ReadOnly Messages As New List(Of String)
@@ -68,6 +69,9 @@ Public Class Ui
                 action = Sub(f) f.Close()
             ElseIf _steps.Count > 0 AndAlso _steps.Peek().Key Is form.GetType() Then
                 action = _steps.Dequeue().Value
+            ElseIf form.Modal Then
+                Messages.Add(form.GetType().Name)
+                action = Sub(f) f.Close()
             Else
                 Continue For
             End If
