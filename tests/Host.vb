@@ -19,6 +19,17 @@ Public Class Host
         App.Show()
     End Sub
 
+    ''' <summary>Logs on with the windows answered as ui says, runs body on the host, then closes its window.</summary>
+    Public Shared Function LogOn(ByVal ui As Ui, ByVal body As Action(Of Host)) As Ui
+        ui.Run(Sub()
+                   Dim host As New Host
+                   host.App.Logon("db.pad", "Chris")
+                   body(host)
+                   host.App.Close()
+               End Sub)
+        Return ui
+    End Function
+
     ''' <summary>The menu item with this urn, or Nothing.</summary>
     Public Function Item(ByVal urn As String) As ToolStripMenuItem
         Dim control As Act.UI.Core.CommandBarControl = App.Explorer.CommandBarCollection("MenuStrip").ControlCollection(urn)

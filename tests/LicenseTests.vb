@@ -19,12 +19,7 @@ Public Class LicenseTests
     ''' <summary>Logs on, answering the windows as ui says; True when the CCE menu came.</summary>
     Private Shared Function LogOn(ByVal ui As Ui) As Boolean
         Dim menu As Boolean
-        ui.Run(Sub()
-                   Dim host As New Host
-                   host.App.Logon("db.pad", "Chris")
-                   menu = host.Item("se.ControlCenter") IsNot Nothing
-                   host.App.Close()
-               End Sub)
+        Host.LogOn(ui, Sub(host) menu = host.Item("se.ControlCenter") IsNot Nothing)
         Return menu
     End Function
 

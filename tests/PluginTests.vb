@@ -46,20 +46,9 @@ Public Class PluginTests
         list.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = text).Selected = True
     End Sub
 
-    ''' <summary>Logs on through the trial, then does the rest on the plug-in's host.</summary>
-    Private Shared Function LogOn(ByVal ui As Ui, ByVal body As Action(Of Host)) As Ui
-        ui.Run(Sub()
-                   Dim host As New Host
-                   host.App.Logon("db.pad", "Chris")
-                   body(host)
-                   host.App.Close()
-               End Sub)
-        Return ui
-    End Function
-
     <Fact>
     Public Sub Log_on_adds_CCE_and_the_CCMenu_menus_and_log_off_removes_those_menus()
-        Dim ui As Ui = LogOn(New Ui().On(Of LicenseForm)(Host.Trial),
+        Dim ui As Ui = Host.LogOn(New Ui().On(Of LicenseForm)(Host.Trial),
             Sub(host)
                 Assert.Equal("CCE", host.Item("se.ControlCenter").Text)
                 Assert.Equal({"Reports"}, Texts(host.Item("se.ControlCenter")))
@@ -80,7 +69,7 @@ Public Class PluginTests
     Public Sub Without_CCMenu_txt_log_on_adds_CCE_alone()
         File.Delete(Path.Combine(_folder, "CCMenu.txt"))
 
-        Dim ui As Ui = LogOn(New Ui().On(Of LicenseForm)(Host.Trial),
+        Dim ui As Ui = Host.LogOn(New Ui().On(Of LicenseForm)(Host.Trial),
             Sub(host) Assert.Empty(Texts(host.Item("se.ControlCenter"))))
 
         Assert.Empty(ui.Messages)
@@ -128,7 +117,7 @@ Public Class PluginTests
             End Sub) _
           .On(Of frmMain)(Sub(f) f.CloseButton.PerformClick())
 
-        LogOn(ui, Sub(host)
+        Host.LogOn(ui, Sub(host)
                       host.Item("se.ControlCenter").PerformClick()
                       host.Item("se.ControlCenter").PerformClick()
                       Assert.Null(host.ReportThread)
@@ -161,7 +150,7 @@ Public Class PluginTests
                 p.ExitButton.PerformClick()
             End Sub)
 
-        LogOn(ui, Sub(host)
+        Host.LogOn(ui, Sub(host)
                       host.Item("se.ControlCenter").PerformClick()
                       Assert.Null(host.ReportThread)
                   End Sub)
@@ -188,7 +177,7 @@ Public Class PluginTests
                 v.Close()
             End Sub)
 
-        LogOn(ui, Sub(host) host.RunReport("se.ControlCenter", ui))
+        Host.LogOn(ui, Sub(host) host.RunReport("se.ControlCenter", ui))
 
         Assert.Equal(Report("Calls"), shownFile)
         Assert.Equal("Chris", shown.LogonUser)
@@ -207,7 +196,7 @@ Public Class PluginTests
                 v.Close()
             End Sub)
 
-        LogOn(ui, Sub(host) host.RunReport("se.ControlCenter.Reports.Weekly.Weekly Sales", ui))
+        Host.LogOn(ui, Sub(host) host.RunReport("se.ControlCenter.Reports.Weekly.Weekly Sales", ui))
 
         Assert.Equal(Report("Sales"), shownFile)
         Assert.Empty(ui.Messages)
