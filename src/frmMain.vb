@@ -41,11 +41,14 @@ Public Class frmMain
     End Sub
     ''' <summary>
     ''' Runs the first pass, then the second, then closes. The second pass runs even when the first
-    ''' stops at its folder check, because Exit Sub leaves only that method.
+    ''' stops at its folder check, because Exit Sub leaves only that method. The window takes no
+    ''' input meanwhile, so neither Download nor Close can run in the middle of a download.
     ''' </summary>
     Private Sub DownloadButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DownloadButton.Click
+        Me.Enabled = False
         Me.DownloadFileWithProgress()
         DeletePleaseWaitDetailsFromFile()
+        Me.Enabled = True
         Me.Close()
     End Sub
     ''' <summary>
@@ -83,6 +86,7 @@ Public Class frmMain
                     DownloadToTextBox.Text.TrimEnd("\") & getFileNameFromUrl(UrlTextBox.Text))
                 UrlTextBox.Text = MyStreamReader.ReadLine
             End While
+            MyStreamReader.Close()
         Catch ex As Exception
             ' Any exception ends the rest of this list.
             MessageBox.Show("Exception Occured in CLICK: " & ex.Message)
@@ -117,6 +121,7 @@ Public Class frmMain
                     DownloadToTextBox.Text.TrimEnd("\") & getFileNameFromUrl(UrlTextBox.Text))
                 UrlTextBox.Text = MyStreamReader.ReadLine
             End While
+            MyStreamReader.Close()
         Catch ex As Exception
             MessageBox.Show("Exception Occured in CLICK: " & ex.Message)
         End Try
@@ -139,6 +144,7 @@ Public Class frmMain
                     DownloadToTextBox.Text.TrimEnd("\") & getFileNameFromUrl(UrlTextBox.Text))
                 UrlTextBox.Text = MyStreamReader.ReadLine
             End While
+            MyStreamReader.Close()
 
         Catch ex As Exception
             MessageBox.Show("Exception Occured in CLICK: " & ex.Message)
@@ -160,6 +166,7 @@ Public Class frmMain
                     DownloadToTextBox.Text.TrimEnd("\") & getFileNameFromUrl(UrlTextBox.Text))
                 UrlTextBox.Text = MyStreamReader.ReadLine
             End While
+            MyStreamReader.Close()
 
         Catch ex As Exception
             MessageBox.Show("Exception Occured in CLICK: " & ex.Message)
@@ -183,6 +190,7 @@ Public Class frmMain
         If File.Exists(FilePath) Then
             Dim MyStreamReader As New System.IO.StreamReader(FilePath)
             Dim strLine As String = MyStreamReader.ReadLine()
+            MyStreamReader.Close()
             If strLine Is Nothing Then Return ""
             Return strLine
         End If
@@ -232,8 +240,8 @@ Public Class frmMain
             ' ArgumentOutOfRangeException.
             .Value = Convert.ToInt32(iNewProgress)
             ProgressLabel.Text = WebFileDownloader.FormatFileSize(iNewProgress) & " of " & WebFileDownloader.FormatFileSize(DownloadProgressBar.Maximum) & " Bytes downloaded"
-            ' DoEvents repaints the progress and also processes pending input, so the buttons stay
-            ' clickable while this runs.
+            ' DoEvents repaints the progress; the window is disabled while it downloads, so no input
+            ' reaches it.
             Application.DoEvents()
         End With
         Show()

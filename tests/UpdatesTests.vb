@@ -56,6 +56,23 @@ Public Class UpdatesTests
     End Sub
 
     <Fact>
+    Public Sub Download_and_Close_clicked_during_a_download_do_not_break_in()
+        Write(36622, _server.Url & "a.txt", _server.Url & "b.bin")
+        Dim ui As New Ui
+        ui.On(Of frmMain)(Sub(f)
+                              f.BeginInvoke(New MethodInvoker(AddressOf f.DownloadButton.PerformClick))
+                              f.BeginInvoke(New MethodInvoker(AddressOf f.CloseButton.PerformClick))
+                              f.DownloadButton.PerformClick()
+                          End Sub)
+
+        ui.Run(AddressOf frmMain.Main)
+
+        Assert.Empty(ui.Messages)
+        Assert.Equal({"a.txt", "b.bin"}, _server.Requests)
+        Assert.Equal(_b, File.ReadAllBytes(Path.Combine(_folder, "b.bin")))
+    End Sub
+
+    <Fact>
     Public Sub A_blank_line_ends_the_list()
         Write(36622, _server.Url & "a.txt", "", _server.Url & "b.bin")
 
