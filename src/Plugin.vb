@@ -32,7 +32,6 @@ Public Class Plugin
     Public Shared sUsername As String
     Public Shared sPassword As String
     Public Shared blnHavePassword As Boolean
-    Private Rptform As frmCrystalViewer
 
     Public MyText As String
     '[Note] DebugError: When DebugError is set to TRUE, you will receive actual error messages.
@@ -73,7 +72,7 @@ Public Class Plugin
     End Sub
     Private Sub MyActApp_AfterLogon(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            ' The lock handler is added again on every logon.
+            ' The lock handler is added on every logon and removed at logoff.
             AddHandler MyActApp.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
 
             ' If either value is Nothing, ToString throws and the menu below is not added.
@@ -104,6 +103,7 @@ Public Class Plugin
     Private Sub MyActApp_BeforeLogoff(ByVal sender As Object, ByVal e As System.EventArgs)
         ' This clears the flag so it does not carry over into the next logon.
         blnHavePassword = False
+        RemoveHandler MyActApp.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
         Me.RemoveCCMenus()
     End Sub
     Private Sub MyActApp_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -371,11 +371,12 @@ Public Class Plugin
 
     ''' <summary>
     ''' This runs on the worker thread. ShowDialog blocks that thread until the viewer closes, and
-    ''' only then is the cleanup below done. Rptform is one field shared by every report thread. If
-    ''' the viewer constructor throws, Rptform stays Nothing and each later block raises
+    ''' only then is the cleanup below done. Each report thread has its own Rptform. If the viewer
+    ''' constructor throws, Rptform stays Nothing and each later block raises
     ''' NullReferenceException; only the last block always shows it.
     ''' </summary>
     Public Sub RunRpt()
+        Dim Rptform As frmCrystalViewer = Nothing
         Try
             Dim ReportTitle As String = MyText
             ' strReportName is Shared, so every thread and Plugin instance sees the last value. It

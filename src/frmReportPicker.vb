@@ -69,38 +69,40 @@ Public Class frmReportPicker
             ' Save writes to this same path, so the two must stay in step or saved favourites will
             ' not be found on the next load.
             If System.IO.File.Exists(appDataPath & "\reportPicks.crpt") Then
-                Dim reader As New System.IO.StreamReader(appDataPath & "\reportPicks.crpt")
+                Using reader As New System.IO.StreamReader(appDataPath & "\reportPicks.crpt")
 
-                ' Peek returns -1 at end of stream, so the loop ends after the last line is read.
-                While reader.Peek() > -1
-                    Dim previousPick As String = reader.ReadLine
+                    ' Peek returns -1 at end of stream, so the loop ends after the last line is read.
+                    While reader.Peek() > -1
+                        Dim previousPick As String = reader.ReadLine
 
-                    If previousPick IsNot Nothing Then
-                        Dim temp As Windows.Forms.ListViewItem
-                        Dim original As Windows.Forms.ListViewItem = Nothing
+                        If previousPick IsNot Nothing Then
+                            Dim temp As Windows.Forms.ListViewItem
+                            Dim original As Windows.Forms.ListViewItem = Nothing
 
 
-                        For Each item As Windows.Forms.ListViewItem In Me.AllReportsList.Items
-                            ' There is no early exit, so if two available items share a title the
-                            ' last one found is moved.
-                            If item.Text = previousPick Then
-                                original = item
+                            For Each item As Windows.Forms.ListViewItem In Me.AllReportsList.Items
+                                ' There is no early exit, so if two available items share a title the
+                                ' last one found is moved.
+                                If item.Text = previousPick Then
+                                    original = item
+                                End If
+                            Next
+
+                            ' A ListViewItem can belong to only one ListView at a time, so a clone
+                            ' goes into the favourites and the original is removed from the available
+                            ' list. A saved title that is no longer listed is passed over.
+                            If original IsNot Nothing Then
+                                temp = original.Clone
+
+                                Me.FavoriteReportsList.Items.Add(temp)
+                                ' Removing the original keeps a report from appearing in both lists at
+                                ' once.
+                                Me.AllReportsList.Items.Remove(original)
                             End If
-                        Next
+                        End If
+                    End While
 
-                        ' A ListViewItem can belong to only one ListView at a time, so a clone
-                        ' goes into the favourites and the original is removed from the available
-                        ' list.
-                        temp = original.Clone
-
-                        Me.FavoriteReportsList.Items.Add(temp)
-                        ' Removing the original keeps a report from appearing in both lists at
-                        ' once.
-                        Me.AllReportsList.Items.Remove(original)
-                    End If
-                End While
-
-                reader.Close()
+                End Using
             End If
         Catch ex As Exception
 
@@ -174,6 +176,7 @@ Public Class frmReportPicker
             Dim rules As New StreamReader(XmlFileName)
             ' Only the first line of the rules file is used as the reports path.
             Dim RulesFilePath = rules.ReadLine()
+            rules.Close()
 
             If RulesFilePath Is Nothing Then
                 Return ""
@@ -184,9 +187,9 @@ Public Class frmReportPicker
 
             Dim myDocPath As String = Application.StartupPath
             ' Concatenating with an empty string yields a string even when the registry gives
-            ' nothing back.
+            ' nothing back. The registry's Reports value is the reports folder itself.
             Dim defaultPath As String = RegistryForReportsPath() & ""
-            Return defaultPath & "\reportsdefault.xml"
+            Return defaultPath
 
         End If
 

@@ -1,3 +1,6 @@
+Imports System.Threading
+Imports Microsoft.Win32
+
 ''' <summary>
 ''' The plug-in as the Act! stand-in drives it: log-on, the CCE menu and its picker, the report viewer
 ''' and the CCMenu.txt menus, on reports and files made here.
@@ -129,6 +132,50 @@ Public Class PluginTests
     End Sub
 
     <Fact>
+    Public Sub A_saved_favourite_no_longer_listed_is_passed_over_and_Save_still_writes()
+        File.WriteAllLines(Picks, {Report("Gone"), Report("Sales")})
+        Dim favourites() As String
+        Dim ui As New Ui
+        ui.On(Of LicenseForm)(Host.Trial) _
+          .On(Of frmReportPicker)(
+            Sub(p)
+                favourites = Texts(p.FavoriteReportsList)
+                p.SaveButton.PerformClick()
+                p.ExitButton.PerformClick()
+            End Sub)
+
+        Host.LogOn(ui, Sub(host) host.Item("se.ControlCenter").PerformClick())
+
+        Assert.Equal({Report("Sales")}, favourites)
+        Assert.Equal({Report("Sales")}, File.ReadAllLines(Picks))
+        Assert.Empty(ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub Without_the_rules_file_the_picker_lists_the_registry_reports_folder()
+        Const Key As String = "Software\QuateRen Multimedia Systems"
+        File.Delete(_rules)
+        Registry.LocalMachine.CreateSubKey(Key).SetValue("Reports", _folder)
+        Dim listed() As String
+        Dim ui As New Ui
+        ui.On(Of LicenseForm)(Host.Trial) _
+          .On(Of frmReportPicker)(
+            Sub(p)
+                listed = Texts(p.AllReportsList)
+                p.ExitButton.PerformClick()
+            End Sub)
+
+        Try
+            Host.LogOn(ui, Sub(host) host.Item("se.ControlCenter").PerformClick())
+        Finally
+            Registry.LocalMachine.DeleteSubKeyTree(Key)
+        End Try
+
+        Assert.Equal({Report("Calls"), Report("Contacts"), Report("Sales")}, listed)
+        Assert.Empty(ui.Messages)
+    End Sub
+
+    <Fact>
     Public Sub The_picker_keeps_order_at_the_list_ends_and_RUN_needs_a_selection()
         Dim order() As String
         Dim ui As New Ui
@@ -199,6 +246,33 @@ Public Class PluginTests
         Host.LogOn(ui, Sub(host) host.RunReport("se.ControlCenter.Reports.Weekly.Weekly Sales", ui))
 
         Assert.Equal(Report("Sales"), shownFile)
+        Assert.Empty(ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub A_second_report_opened_while_the_first_is_shown_keeps_its_own_viewer()
+        Dim first, second As frmCrystalViewer
+        Dim ui As New Ui
+        ui.On(Of LicenseForm)(Host.Trial) _
+          .On(Of frmCrystalViewer)(Sub(v) first = v) _
+          .On(Of frmCrystalViewer)(Sub(v) second = v)
+
+        ' Under Mono a modal viewer disables the other windows: the host runs the second item's
+        ' command itself, and the second viewer closes before the first.
+        Host.LogOn(ui, Sub(host)
+                           host.Item("se.ControlCenter.Reports.Weekly.Weekly Sales").PerformClick()
+                           Dim one As Thread = host.ReportThread
+                           ui.WaitUntil(Function() first IsNot Nothing)
+                           host.Plugin.StartThread("Calls")
+                           ui.WaitUntil(Function() second IsNot Nothing)
+                           Assert.Equal(Report("Calls"), second.MyReportDocument.FileName)
+                           second.Invoke(New MethodInvoker(AddressOf second.Close))
+                           ui.WaitUntil(Function() Not host.ReportThread.IsAlive)
+                           first.Invoke(New MethodInvoker(AddressOf first.Close))
+                           ui.WaitUntil(Function() Not one.IsAlive)
+                       End Sub)
+
+        Assert.True(first.IsDisposed)
         Assert.Empty(ui.Messages)
     End Sub
 End Class
