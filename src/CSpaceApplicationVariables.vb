@@ -101,6 +101,7 @@ Public Class MyDirectories
             ' This reads the same default value again, so the padfile folder comes from the
             ' untruncated registry text, not from strACTDatabaseDir.
             MyVariables.strACTPadfileDir = rkACTKey.GetValue("")
+            rkACTKey.Close()
             ' Mid keeps the first LastIndexOf("\") characters, so the last backslash and anything
             ' after it are dropped. For example, "C:\A\B\x.pad" has its last backslash at index 6
             ' and gives "C:\A\B", with no trailing backslash. If there is no backslash, the length

@@ -58,8 +58,9 @@ Public Class frmAffiliates
     Private Sub OKButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKButton.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         ' The combo is bound to this same table, so SelectedIndex is also the row index; column 1
-        ' holds the identifier. Setting DialogResult closes the form.
-        Me.AffiliateID = CType(ds.Tables("Affiliates").Rows.Item(AffiliatesComboBox.SelectedIndex).Item(1), String)
+        ' holds the identifier. With no rows there is no selection, and no identifier is taken.
+        ' Setting DialogResult closes the form.
+        If AffiliatesComboBox.SelectedIndex > -1 Then Me.AffiliateID = CType(ds.Tables("Affiliates").Rows.Item(AffiliatesComboBox.SelectedIndex).Item(1), String)
 
     End Sub
 

@@ -160,26 +160,31 @@ Public Class LicenseTests
     End Sub
 
     <Fact>
-    Public Sub The_affiliates_window_gives_the_chosen_id_and_Cancel_gives_none()
+    Public Sub The_affiliates_window_gives_the_chosen_id_and_Cancel_or_an_empty_list_gives_none()
         File.WriteAllText(_affiliates, "<Affiliates xmlns=""http://tempuri.org/Affiliates.xsd"">" &
             "<Affiliates><CompanyName>First</CompanyName><AffiliateID>A-1</AffiliateID></Affiliates>" &
             "<Affiliates><CompanyName>Second</CompanyName><AffiliateID>A-2</AffiliateID></Affiliates></Affiliates>")
-        Dim chosen, cancelled As frmAffiliates
+        Dim chosen, cancelled, empty As frmAffiliates
         Dim ui As New Ui
         ui.On(Of frmAffiliates)(Sub(a)
                                     a.AffiliatesComboBox.SelectedIndex = 1
                                     a.OKButton.PerformClick()
                                 End Sub) _
-          .On(Of frmAffiliates)(Sub(a) a.CancelActionButton.PerformClick())
+          .On(Of frmAffiliates)(Sub(a) a.CancelActionButton.PerformClick()) _
+          .On(Of frmAffiliates)(Sub(a) a.OKButton.PerformClick())
 
         ui.Run(Sub()
                    chosen = New frmAffiliates
                    Assert.Equal(DialogResult.OK, chosen.ShowDialog())
                    cancelled = New frmAffiliates
                    Assert.Equal(DialogResult.Cancel, cancelled.ShowDialog())
+                   File.WriteAllText(_affiliates, "<Affiliates xmlns=""http://tempuri.org/Affiliates.xsd"" />")
+                   empty = New frmAffiliates
+                   Assert.Equal(DialogResult.OK, empty.ShowDialog())
                End Sub)
 
         Assert.Equal("A-2", chosen.AffiliateID)
         Assert.Null(cancelled.AffiliateID)
+        Assert.Null(empty.AffiliateID)
     End Sub
 End Class
