@@ -46,8 +46,8 @@ Public Class frmMain
     ''' </summary>
     Private Sub DownloadButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DownloadButton.Click
         Me.Enabled = False
-        Me.DownloadFileWithProgress()
-        DeletePleaseWaitDetailsFromFile()
+        Me.DownloadFirstPass()
+        DownloadSecondPass()
         Me.Enabled = True
         Me.Close()
     End Sub
@@ -55,13 +55,13 @@ Public Class frmMain
     ''' Stops with a message unless the configured download folder exists. The optional list runs
     ''' before the main list.
     ''' </summary>
-    Private Sub DownloadFileWithProgress()
+    Private Sub DownloadFirstPass()
         Me.DownloadToTextBox.Text = ReadFromFile(GetBasePath() & StringLookup.qm(40164))
         Select Case True
             ' Select Case True runs the first Case whose expression is True.
             Case Directory.Exists(Me.DownloadToTextBox.Text)
                 If File.Exists(GetBasePath() & StringLookup.qm(36649)) Then
-                    ReadPleaseWaitDetailsFromFile()
+                    DownloadOptionalList()
                 End If
             Case Else
                 MessageBox.Show(StringLookup.qm(35071), StringLookup.qm(36659), MessageBoxButtons.OK, MessageBoxIcon.Hand)
@@ -94,12 +94,12 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub DeletePleaseWaitDetailsFromFile()
+    Private Sub DownloadSecondPass()
         Me.DownloadToTextBox.Text = ReadFromFile(GetBasePath() & StringLookup.qm(40164))
         Select Case True
             Case Directory.Exists(Me.DownloadToTextBox.Text)
                 If File.Exists(GetBasePath() & StringLookup.qm(36715)) Then
-                    CheckAndDeleteFileFirst()
+                    DownloadSecondOptionalList()
                 End If
             Case Else
                 MessageBox.Show(StringLookup.qm(35071), StringLookup.qm(36659), MessageBoxButtons.OK, MessageBoxIcon.Hand)
@@ -128,7 +128,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Function ReadPleaseWaitDetailsFromFile()
+    Private Sub DownloadOptionalList()
         Try
             _Downloader = New WebFileDownloader
             Me.DownloadToTextBox.Text = ReadFromFile(GetBasePath() & StringLookup.qm(40164))
@@ -149,9 +149,9 @@ Public Class frmMain
         Catch ex As Exception
             MessageBox.Show("Exception Occured in CLICK: " & ex.Message)
         End Try
-    End Function
+    End Sub
 
-    Private Function CheckAndDeleteFileFirst()
+    Private Sub DownloadSecondOptionalList()
         Try
             _Downloader = New WebFileDownloader
             Me.DownloadToTextBox.Text = ReadFromFile(GetBasePath() & StringLookup.qm(40164))
@@ -171,15 +171,13 @@ Public Class frmMain
         Catch ex As Exception
             MessageBox.Show("Exception Occured in CLICK: " & ex.Message)
         End Try
-    End Function
+    End Sub
 
     ''' <summary>
     ''' All settings and list files are resolved against this path.
     ''' </summary>
     Private Function GetBasePath() As String
-        Dim strStartupPath As String
-        strStartupPath = Application.StartupPath
-        Return strStartupPath & StringLookup.qm(33686)
+        Return Application.StartupPath & StringLookup.qm(33686)
     End Function
 
     ''' <summary>
@@ -246,7 +244,7 @@ Public Class frmMain
         End With
         Show()
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'clear the label progress
         ProgressLabel.Text = String.Empty
         'clear the form textboxes
