@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Xml
 Public Class frmReportPicker
     Dim m_app As Act.UI.ActApplication
-    Dim m_csMan As Act.Framework.ActFramework
+    Dim m_actFramework As Act.Framework.ActFramework
     Dim colTitles As New Collection
     Dim colFiles As New Collection
     Dim colFileNames As New Collection
@@ -50,18 +50,18 @@ Public Class frmReportPicker
         End Set
     End Property
 
-    Private Sub frmMailingList_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub frmReportPicker_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' The comparison is an equality test, so only Ctrl on its own reveals the download button.
         If Control.ModifierKeys = Keys.Control Then
             DownloadButton.Visible = True
         End If
     End Sub
     ' when the form is loaded 
-    Private Sub sMailingListOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmReportPicker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The app property must be set before the form is shown, because loading reads the
         ' framework from it straight away.
-        m_csMan = m_app.ActFramework
+        m_actFramework = m_app.ActFramework
 
         loadReports()
 
@@ -114,9 +114,9 @@ Public Class frmReportPicker
     ' a subroutine to populate the available reports ListView with the contact fields
     Private Sub loadcontacts()
         Try
-            m_csMan = m_app.ActFramework
+            m_actFramework = m_app.ActFramework
 
-            For Each desc As Act.Framework.Contacts.ContactFieldDescriptor In m_csMan.Contacts.GetContactFieldDescriptors
+            For Each desc As Act.Framework.Contacts.ContactFieldDescriptor In m_actFramework.Contacts.GetContactFieldDescriptors
                 Dim conDesc As Act.Framework.Contacts.ContactFieldDescriptor = desc
                 Me.AllReportsList.Items.Add(conDesc.DisplayName)
                 colTitles.Add(conDesc.TableName & "." & conDesc.ColumnName, conDesc.DisplayName)
@@ -131,7 +131,7 @@ Public Class frmReportPicker
     Private Sub loadReports()
         'try catch block shows for errors in the code
         Try
-            Dim sPath = ReadReportPath(ExecutingPath())
+            Dim sPath = ReadReportPath(RulesFilePath())
             ' GetFiles returns full paths, which the next step trims into the titles shown and
             ' saved.
             Dim files() As String = IO.Directory.GetFiles(sPath, "*.rpt")
@@ -156,7 +156,7 @@ Public Class frmReportPicker
     End Sub
 
     ' returns the path of the rules file next to the executable
-    Private Function ExecutingPath() As String
+    Private Function RulesFilePath() As String
         Dim XmlFileName As String = Application.StartupPath
         XmlFileName += "\rulestxt.xml"
         Return XmlFileName
@@ -169,27 +169,22 @@ Public Class frmReportPicker
     'give me the path, otherwise build it from the registry
     Private Function ReadReportPath(ByVal XmlFileName As String) As String
 
-        Dim fileExists As Boolean = System.IO.File.Exists(XmlFileName)
-
-        If fileExists = True Then
+        If System.IO.File.Exists(XmlFileName) Then
             'ReadReportPath. This reads the xml file and gets the path
             Dim rules As New StreamReader(XmlFileName)
             ' Only the first line of the rules file is used as the reports path.
-            Dim RulesFilePath = rules.ReadLine()
+            Dim ReportsPath = rules.ReadLine()
             rules.Close()
 
-            If RulesFilePath Is Nothing Then
+            If ReportsPath Is Nothing Then
                 Return ""
             End If
 
-            Return RulesFilePath
+            Return ReportsPath
         Else
 
-            Dim myDocPath As String = Application.StartupPath
-            ' Concatenating with an empty string yields a string even when the registry gives
-            ' nothing back. The registry's Reports value is the reports folder itself.
-            Dim defaultPath As String = RegistryForReportsPath() & ""
-            Return defaultPath
+            ' The registry's Reports value is the reports folder itself.
+            Return RegistryForReportsPath()
 
         End If
 
@@ -197,8 +192,8 @@ Public Class frmReportPicker
 
     ' this function reads the registry and returns the reports file path 
     Private Function RegistryForReportsPath() As String
-        Dim FactoryRoot As String = "Software\QuateRen Multimedia Systems"
-        Dim localKey As RegistryKey = Registry.LocalMachine.OpenSubKey(FactoryRoot, False)
+        Dim ReportsKey As String = "Software\QuateRen Multimedia Systems"
+        Dim localKey As RegistryKey = Registry.LocalMachine.OpenSubKey(ReportsKey, False)
         Dim SavedReportsPath As String = String.Empty
 
         'this checks the local machine key, verifies it exists, and gets the reports file path
@@ -214,21 +209,11 @@ Public Class frmReportPicker
     ' ADD REPORT BUTTON MOVES SELECTED REPORTS TO THE FAVORITE REPORTS LISTVIEW 
     Private Sub btnRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightButton.Click
 
-        Dim i As Integer
-        Dim n As Integer
         Dim item As ListViewItem
-
-        Dim Orig As ListViewItem
-
-
-        ' i factors in if there are selected items 
-        i = Me.AllReportsList.SelectedItems.Count
-
-        n = 1
 
         ' Only an exact single selection is moved; the designer sets MultiSelect to False on both
         ' lists.
-        If i = n Then
+        If Me.AllReportsList.SelectedItems.Count = 1 Then
             item = Me.AllReportsList.SelectedItems.Item(0)
 
             ' creates clone to put in selected items 
@@ -239,9 +224,7 @@ Public Class frmReportPicker
             Me.FavoriteReportsList.Items.Add(temp)
 
             ' removes from the listview 
-            Orig = item
-
-            Me.AllReportsList.Items.Remove(Orig)
+            Me.AllReportsList.Items.Remove(item)
         End If
 
     End Sub
@@ -250,15 +233,8 @@ Public Class frmReportPicker
     Private Sub btnLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftButton.Click
 
         Dim item As ListViewItem
-        Dim Orig As ListViewItem
-        Dim i As Integer
-        Dim n As Integer
 
-        ' this factors in whether there are items in the listview 
-        i = Me.FavoriteReportsList.SelectedItems.Count
-
-        n = 1
-        If i = n Then
+        If Me.FavoriteReportsList.SelectedItems.Count = 1 Then
             item = Me.FavoriteReportsList.SelectedItems.Item(0)
 
             ' creates a clone to put in the listview 
@@ -270,8 +246,7 @@ Public Class frmReportPicker
             ' adds clone to listview 
             Me.AllReportsList.Items.Add(temp)
 
-            Orig = item
-            Me.FavoriteReportsList.Items.Remove(Orig)
+            Me.FavoriteReportsList.Items.Remove(item)
         End If
 
     End Sub
@@ -287,9 +262,7 @@ Public Class frmReportPicker
 
             ' adds clone to listview 
             FavoriteReportsList.Items.Add(temp)
-            Dim orig As ListViewItem
-            orig = lvi
-            AllReportsList.Items.Remove(orig)
+            AllReportsList.Items.Remove(lvi)
         Next
 
     End Sub
@@ -304,9 +277,7 @@ Public Class frmReportPicker
 
             ' adds clone to listview 
             AllReportsList.Items.Add(temp)
-            Dim orig As ListViewItem
-            orig = lvi
-            FavoriteReportsList.Items.Remove(orig)
+            FavoriteReportsList.Items.Remove(lvi)
 
         Next
     End Sub
@@ -318,8 +289,7 @@ Public Class frmReportPicker
 
     'MOVES THE PLACEMENT OF A SELECTED REPORT IN THE FAVORITE REPORTS LISTVIEW UP ONE SPOT
     Private Sub btnMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpButton.Click
-        Dim TempMemberPosition As Long
-        Dim TempActualMemberPosition As Long
+        Dim TempMemberPosition As Integer
         Dim TempItem As ListViewItem
 
         If FavoriteReportsList.SelectedItems.Count = 0 Then
@@ -333,23 +303,19 @@ Public Class frmReportPicker
             Exit Sub
         End If
 
-        TempActualMemberPosition = TempMemberPosition
-
-
         TempItem = FavoriteReportsList.SelectedItems(0)
 
 
         ' The item is removed before it is inserted so the same object can be reinserted one place
         ' higher.
-        FavoriteReportsList.Items.RemoveAt(TempActualMemberPosition)
+        FavoriteReportsList.Items.RemoveAt(TempMemberPosition)
 
-        FavoriteReportsList.Items.Insert((TempActualMemberPosition - 1), TempItem)
+        FavoriteReportsList.Items.Insert((TempMemberPosition - 1), TempItem)
     End Sub
 
     'MOVES THE PLACEMENT OF A SELECTED REPORT IN THE FAVORITE REPORTS LISTVIEW DOWN ONE SPOT
     Private Sub btnMoveDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownButton.Click
-        Dim TempMemberPosition As Long
-        Dim TempActualMemberPosition As Long
+        Dim TempMemberPosition As Integer
         Dim TempItem As ListViewItem
 
         If FavoriteReportsList.SelectedItems.Count = 0 Then
@@ -364,15 +330,12 @@ Public Class frmReportPicker
             Exit Sub
         End If
 
-        TempActualMemberPosition = TempMemberPosition
-
-
         TempItem = FavoriteReportsList.SelectedItems(0)
 
 
-        FavoriteReportsList.Items.RemoveAt(TempActualMemberPosition)
+        FavoriteReportsList.Items.RemoveAt(TempMemberPosition)
 
-        FavoriteReportsList.Items.Insert((TempActualMemberPosition + 1), TempItem)
+        FavoriteReportsList.Items.Insert((TempMemberPosition + 1), TempItem)
     End Sub
 
     ' FIELDING TO PLACING FAVORITE REPORTS IN SOMEWHERE TO SAVE SO THAT IT POPULATES UPON RELOADING OF FORM
@@ -420,12 +383,8 @@ Public Class frmReportPicker
 
     ' RUN BUTTON PICKS THE SELECTED REPORT AND CLOSES THE FORM
     Private Sub btnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfirmButton.Click
-        Dim count = Me.FavoriteReportsList.SelectedItems.Count
-        Dim counter = 0
-
-
         ' A favourite selection takes precedence over one in the available list.
-        If count > counter Then
+        If Me.FavoriteReportsList.SelectedItems.Count > 0 Then
 
             m_reportToRun = Me.FavoriteReportsList.SelectedItems(0).Text
             ' ReportToRun is set only on this path or the next one; Exit and the no-selection case
