@@ -21,7 +21,7 @@ Public Class Plugin
     Private strLine As String = ""
     Private CCMenuItems As New ArrayList
     Private CCMenuFile As New ArrayList
-    Private SepLine As Boolean
+    Private IsMenuLine As Boolean
     Private CurrentPosition As Integer
 
     Private mnu1 As String
@@ -76,8 +76,8 @@ Public Class Plugin
             AddHandler MyActApp.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
 
             ' If either value is Nothing, ToString throws and the menu below is not added.
-            sDatabasePad = (MyActApp.PADFileToOpen).ToString()
-            sUsername = (ACTFM.CurrentUser.UserLogOn).ToString()
+            sDatabasePad = MyActApp.PADFileToOpen.ToString()
+            sUsername = ACTFM.CurrentUser.UserLogOn.ToString()
 
             ' The menus come only with a registered licence or the trial the user goes on with.
             Dim License As New LicenseForm
@@ -161,7 +161,7 @@ Public Class Plugin
     Public Sub OnUnLoad() Implements Act.UI.IPlugin.OnUnLoad
     End Sub
 
-    Public Sub NoOpp(ByVal text As String)
+    Public Sub NoOp(ByVal text As String)
         ' This does not do anything yet.
     End Sub
 
@@ -198,12 +198,12 @@ Public Class Plugin
                     If Me.MenuItemExists("se.ControlCenter." & CCMenu.Title) Then
                         Me.RemoveMenuItem("se.ControlCenter." & CCMenu.Title)
                     End If
-                    Me.AddMenuItem("se.ControlCenter." & CCMenu.Title, CCMenu.Title, AddressOf NoOpp)
+                    Me.AddMenuItem("se.ControlCenter." & CCMenu.Title, CCMenu.Title, AddressOf NoOp)
                 Case "MENU2"
                     If Me.MenuItemExists("se.ControlCenter." & CCMenu.Menu1 & "." & CCMenu.Title) Then
                         Me.RemoveMenuItem("se.ControlCenter." & CCMenu.Menu1 & "." & CCMenu.Title)
                     End If
-                    Me.AddMenuItem("se.ControlCenter." & CCMenu.Menu1 & "." & CCMenu.Title, CCMenu.Title, AddressOf NoOpp)
+                    Me.AddMenuItem("se.ControlCenter." & CCMenu.Menu1 & "." & CCMenu.Title, CCMenu.Title, AddressOf NoOp)
                 Case "MENU3"
                     If Me.MenuItemExists("se.ControlCenter." & CCMenu.Menu1 & "." & CCMenu.Menu2 & "." & CCMenu.Title) Then
                         Me.RemoveMenuItem("se.ControlCenter." & CCMenu.Menu1 & "." & CCMenu.Menu2 & "." & CCMenu.Title)
@@ -216,8 +216,7 @@ Public Class Plugin
     Public Sub RemoveCCMenus()
         ' Walking backwards removes children before their parents.
         For i As Integer = (Me.CCMenuItems.Count - 1) To 0 Step -1
-            Dim x1 As String = (Me.CCMenuItems(i).Kind)
-            Select Case x1
+            Select Case Me.CCMenuItems(i).Kind
                 Case "MENU1"
                     Try
                         If Me.MenuItemExists("se.ControlCenter." & Me.CCMenuItems(i).Title) Then
@@ -264,10 +263,10 @@ Public Class Plugin
     Public Sub CreateMenuArray()
         For Each strLine1 As String In Me.CCMenuFile
             Me.strLine = strLine1
-            Dim SomeItems As MenuEntry = (MenuLine(Me.strLine))
-            If SomeItems IsNot Nothing Then
+            Dim Entry As MenuEntry = MenuLine(Me.strLine)
+            If Entry IsNot Nothing Then
                 Try
-                    Me.CCMenuItems.Add(SomeItems)
+                    Me.CCMenuItems.Add(Entry)
                 Catch ex As Exception
                     If DebugError Then
                         MessageBox.Show("Dynamic menu creation failed. No menu item added.")
@@ -285,42 +284,42 @@ Public Class Plugin
     ''' before children in the file. Lines without a known prefix return Nothing and do not advance
     ''' CurrentPosition.
     ''' </summary>
-    Private Function MenuLine(ByVal astrCCMenuFile As String) As MenuEntry
-        Dim SomeItems As Integer
-        Dim MyItems As New MenuEntry
-        SepLine = True
-        If (astrCCMenuFile.Trim().StartsWith("X::")) Then
-            MyItems.Kind = "MENU3"
-            Dim Title As String
-            SomeItems = (astrCCMenuFile.IndexOf(":", 3))
-            MyItems.Title = (astrCCMenuFile.Substring(3, (SomeItems - 3)))
-            Title = (Trim((astrCCMenuFile.Substring((SomeItems + 1), (astrCCMenuFile.Length - (SomeItems + 1))))))
+    Private Function MenuLine(ByVal MenuFileLine As String) As MenuEntry
+        Dim TitleEnd As Integer
+        Dim Entry As New MenuEntry
+        IsMenuLine = True
+        If MenuFileLine.Trim().StartsWith("X::") Then
+            Entry.Kind = "MENU3"
+            Dim ReportPath As String
+            TitleEnd = MenuFileLine.IndexOf(":", 3)
+            Entry.Title = MenuFileLine.Substring(3, TitleEnd - 3)
+            ReportPath = Trim(MenuFileLine.Substring(TitleEnd + 1, MenuFileLine.Length - (TitleEnd + 1)))
             ' Collection keys are case-insensitive, so a repeated MENU3 title throws
             ' ArgumentException. That exception is not caught here or in CreateMenuArray.
-            colMenuItems.Add(Title, MyItems.Title, Nothing, Nothing)
-            mnu3 = astrCCMenuFile.Substring(3, (SomeItems - 3))
-            MyItems.Menu3 = mnu3
-        ElseIf (astrCCMenuFile.Trim().StartsWith("PR::")) Then
-            MyItems.Kind = "MENU2"
-            MyItems.Title = astrCCMenuFile.Substring(4)
-            mnu2 = astrCCMenuFile.Substring(4)
+            colMenuItems.Add(ReportPath, Entry.Title, Nothing, Nothing)
+            mnu3 = MenuFileLine.Substring(3, TitleEnd - 3)
+            Entry.Menu3 = mnu3
+        ElseIf MenuFileLine.Trim().StartsWith("PR::") Then
+            Entry.Kind = "MENU2"
+            Entry.Title = MenuFileLine.Substring(4)
+            mnu2 = MenuFileLine.Substring(4)
             mnu3 = String.Empty
-        ElseIf (astrCCMenuFile.Trim().StartsWith("R::")) Then
-            MyItems.Kind = "MENU1"
-            MyItems.Title = astrCCMenuFile.Substring(3)
-            mnu1 = astrCCMenuFile.Substring(3)
+        ElseIf MenuFileLine.Trim().StartsWith("R::") Then
+            Entry.Kind = "MENU1"
+            Entry.Title = MenuFileLine.Substring(3)
+            mnu1 = MenuFileLine.Substring(3)
             mnu2 = String.Empty
             mnu3 = String.Empty
         Else
-            SepLine = False
+            IsMenuLine = False
         End If
-        If SepLine Then
-            MyItems.Order = CurrentPosition
-            MyItems.Menu1 = mnu1
-            MyItems.Menu2 = mnu2
-            MyItems.Menu3 = mnu3
+        If IsMenuLine Then
+            Entry.Order = CurrentPosition
+            Entry.Menu1 = mnu1
+            Entry.Menu2 = mnu2
+            Entry.Menu3 = mnu3
             CurrentPosition += 1
-            Return MyItems
+            Return Entry
         End If
 
         Return Nothing
@@ -358,15 +357,15 @@ Public Class Plugin
         Dim x As Object = New frmReportPicker
         x.app = MyActApp
         x.ShowDialog()
-        ' RunRpt reads cProgramselector from the worker thread. A second launch before that read
+        ' RunRpt reads PickedReport from the worker thread. A second launch before that read
         ' overwrites it. Only Nothing counts as cancel; an empty name still starts a thread.
-        cProgramselector = x.ReportToRun
-        If cProgramselector IsNot Nothing Then
+        PickedReport = x.ReportToRun
+        If PickedReport IsNot Nothing Then
             StartThread("")
         End If
     End Sub
 
-    Private cProgramselector As String = String.Empty
+    Private PickedReport As String = String.Empty
 #End Region
 
     ''' <summary>
@@ -382,7 +381,7 @@ Public Class Plugin
             ' strReportName is Shared, so every thread and Plugin instance sees the last value. It
             ' is set before the viewer is constructed.
             ' A CCMenu.txt item runs the report kept for its title; CCE runs the picker's choice.
-            strReportName = If(ReportTitle = "", cProgramselector, colMenuItems(ReportTitle))
+            strReportName = If(ReportTitle = "", PickedReport, colMenuItems(ReportTitle))
             Rptform = New frmCrystalViewer
         Catch ex As Exception
             MessageBox.Show(ex.Message)
