@@ -148,8 +148,8 @@ Public Class Plugin
             ' The command is revoked before the menu item is removed. Failures here are shown only
             ' when DebugError is True.
             MyActApp.RevokeCommand(urn) 'It has been asked not to do this.... ;)
-            Dim Menuz As CommandBarControl = MyActApp.Explorer.CommandBarCollection("MenuStrip").ControlCollection(urn)
-            MyActApp.Explorer.CommandBarCollection("MenuStrip").ControlCollection(Me.GetParentControlURN(urn)).RemoveSubItem(Menuz)
+            Dim ItemToRemove As CommandBarControl = MyActApp.Explorer.CommandBarCollection("MenuStrip").ControlCollection(urn)
+            MyActApp.Explorer.CommandBarCollection("MenuStrip").ControlCollection(Me.GetParentControlURN(urn)).RemoveSubItem(ItemToRemove)
         Catch ex As Exception
             If DebugError Then
                 MessageBox.Show("RemoveMenuItem ex.Message: " & ex.ToString)
@@ -354,12 +354,12 @@ Public Class Plugin
 
 #Region "Control Center Essentials"
     Private Sub CCEssentials()
-        Dim x As Object = New frmReportPicker
-        x.app = MyActApp
-        x.ShowDialog()
+        Dim Picker As New frmReportPicker
+        Picker.app = MyActApp
+        Picker.ShowDialog()
         ' RunRpt reads PickedReport from the worker thread. A second launch before that read
         ' overwrites it. Only Nothing counts as cancel; an empty name still starts a thread.
-        PickedReport = x.ReportToRun
+        PickedReport = Picker.ReportToRun
         If PickedReport IsNot Nothing Then
             StartThread("")
         End If
@@ -422,7 +422,7 @@ Public Class Plugin
             Rptform.Dispose() ' Disposes the form
             Rptform = Nothing
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
             MessageBox.Show(ex.ToString)
         End Try
 
